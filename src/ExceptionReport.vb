@@ -37,7 +37,10 @@ Public Class ExceptionReport : Inherits UserControlHostForm
             ' later TLS connections in the process too.
             ServicePointManager.ServerCertificateValidationCallback = AddressOf ExceptionReport.ValidateCertificate
 
-            Dim SmtpClient = New SmtpClient("smtp.vendor.example")
+            ' Host and port come from the .config's system.net/mailSettings; the vendor's server
+            ' where it names none.
+            Dim SmtpClient = New SmtpClient()
+            If String.IsNullOrEmpty(SmtpClient.Host) Then SmtpClient.Host = "smtp.vendor.example"
             Dim Proc = System.Diagnostics.Process.GetCurrentProcess
 
             Dim ReportSubject As String = String.Format("Exception Report [{0}]", Proc.ProcessName)
@@ -56,7 +59,9 @@ Public Class ExceptionReport : Inherits UserControlHostForm
             Dim ReportBody As String = ReportText.ToString
 
             ' Authenticates to the SMTP server as the logged-on Windows user.
-            SmtpClient.UseDefaultCredentials = True
+            ' Mono throws NotImplementedException for default credentials, so there it sends
+            ' without authenticating.
+            If Type.GetType("Mono.Runtime") Is Nothing Then SmtpClient.UseDefaultCredentials = True
             SmtpClient.EnableSsl = True
             SmtpClient.Send("exceptionreport@vendor.example", "exceptionreport@vendor.example", ReportSubject, ReportBody)
             MessageBox.Show("Thank you for reporting this issue", "Issue Reported", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -141,7 +141,7 @@ Public Class ScrollGrid
                 ' The scan runs before the new reading is stored. If no stored reading is above
                 ' 75% of the scale, the scale shrinks to 1.25 times the largest one. For example,
                 ' a scale of 200 with a peak of 100 becomes 125.
-                For I = 1 To _MaxPoints
+                For I = 0 To _MaxPoints
                     If PointBuffer(I) > 0.75 * (_MaxValue) Then NewScale = False
                     If PointBuffer(I) > CurrentMax Then
                         CurrentMax = PointBuffer(I)

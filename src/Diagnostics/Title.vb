@@ -55,7 +55,7 @@ Public Class Title
             ' A negative count hides the label. 0 uses the "No" wording, 1 reads "1 Current
             ' Connection" and 5 reads "5 Current Connections".
             TotalCurrentConnectionsLabel.Visible = (_ConnectionsCount >= 0)
-            TotalCurrentConnectionsLabel.Text = String.Format("{0} Current Connection{1}", IIf(_ConnectionsCount > 0, _ConnectionsCount, "No "), IIf(_ConnectionsCount = 1, "", "s"))
+            TotalCurrentConnectionsLabel.Text = String.Format("{0} Current Connection{1}", IIf(_ConnectionsCount > 0, _ConnectionsCount, "No"), IIf(_ConnectionsCount = 1, "", "s"))
         End Set
     End Property
 

@@ -180,8 +180,8 @@ Public Class ScrollGrid
         If Me.Visible Then GraphDisplay.Invalidate()
     End Sub
 
-    Private Sub DrawGraph()
-        GraphDisplay.CreateGraphics.Clear(System.Drawing.Color.Black)
+    Private Sub DrawGraph(ByVal e As System.Drawing.Graphics)
+        e.Clear(System.Drawing.Color.Black)
 
         If _MaxPoints = 0 Or PointBuffer Is Nothing Then Exit Sub
 
@@ -206,7 +206,7 @@ Public Class ScrollGrid
 
             X2 = ((I + 1) / _MaxPoints) * GraphDisplay.ClientSize.Width
             Y2 = (PointBuffer(Point) / _MaxValue) * GraphDisplay.ClientSize.Height
-            GraphDisplay.CreateGraphics.DrawLine(Pens.Yellow, X1, GraphDisplay.ClientSize.Height - Y1, X2, GraphDisplay.ClientSize.Height - Y2)
+            e.DrawLine(Pens.Yellow, X1, GraphDisplay.ClientSize.Height - Y1, X2, GraphDisplay.ClientSize.Height - Y2)
         Next
     End Sub
 
@@ -357,7 +357,7 @@ Public Class ScrollGrid
         If _FillGraph Then
             DrawGraph2(e.Graphics)
         Else
-            DrawGraph()
+            DrawGraph(e.Graphics)
         End If
     End Sub
 End Class

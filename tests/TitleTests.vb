@@ -12,7 +12,7 @@ Public Class TitleTests
 
         Drive(Host, Sub()
                         Dim Expansion = Find(Of PictureBox)(Bar, "ExpansionButton")
-                        Dim Click = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                        Dim Click = GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic)
                         Click.Invoke(Expansion, {EventArgs.Empty})
                         Assert.True(Bar.IsExpanded)
                         Assert.NotNull(Expansion.Image)

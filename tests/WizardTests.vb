@@ -187,30 +187,31 @@ Public Class WizardTests
                       End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A bitmap of one colour with a white mark.
+    ''' </summary>
+    Private Shared Function Painted(ByVal Size As Size, ByVal Background As Color, ByVal Mark As Rectangle) As Bitmap
+        Painted = New Bitmap(Size.Width, Size.Height)
+        Using Paint = Graphics.FromImage(Painted)
+            Paint.Clear(Background)
+            Paint.FillRectangle(Brushes.White, Mark)
+        End Using
+    End Function
+
     <Fact>
     Sub SplashImageDocksByShapeAndTakesItsBackground()
         Dim Wizard As New Wizard("Setup", {New StepPage("Only")})
         Drive(Wizard, Sub()
                           Dim Host = Find(Of PictureBox)(Wizard, "ImageHost")
                           Dim Plain = Wizard.ClientSize
-                          Dim Tall As New Bitmap(100, 300)
-                          Using Paint = Graphics.FromImage(Tall)
-                              Paint.Clear(Color.Navy)
-                              Paint.FillRectangle(Brushes.White, 40, 0, 20, 300)
-                          End Using
-                          Wizard.Image = Tall
+                          Wizard.Image = Painted(New Size(100, 300), Color.Navy, New Rectangle(40, 0, 20, 300))
                           Assert.Equal(WizardImagePosition.Left, Wizard.ImagePosition)
                           Assert.True(Host.Visible)
                           Assert.Equal(DockStyle.Left, Host.Dock)
                           Assert.Equal(New Size(Plain.Width + 100, Plain.Height), Wizard.ClientSize)
                           Assert.Equal(Color.Navy.ToArgb, Wizard.ImageBackColor.ToArgb)
 
-                          Dim Wide As New Bitmap(300, 60)
-                          Using Paint = Graphics.FromImage(Wide)
-                              Paint.Clear(Color.Olive)
-                              Paint.FillRectangle(Brushes.White, 0, 0, 1, 1)
-                          End Using
-                          Wizard.Image = Wide
+                          Wizard.Image = Painted(New Size(300, 60), Color.Olive, New Rectangle(0, 0, 1, 1))
                           Assert.Equal(DockStyle.Top, Host.Dock)
                           Assert.Equal(New Size(Plain.Width, Plain.Height + 60), Wizard.ClientSize)
                           Assert.Equal(Color.Navy.ToArgb, Wizard.ImageBackColor.ToArgb)

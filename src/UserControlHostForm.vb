@@ -87,7 +87,7 @@ Public Class UserControlHostForm
         AddHandler Button.Click, Sub() Me.ButtonClicked(Action, Result)
         Me.ButtonsLayout.Controls.Add(Button)
 
-        If Result = DialogResult.OK OrElse Result = DialogResult.Yes Then
+        If IsAccepting(Result) Then
             Me.AcceptingButton = Button
             Me.UpdateAcceptingButton()
         End If
@@ -98,7 +98,7 @@ Public Class UserControlHostForm
 
     Private Sub ButtonClicked(ByVal Action As Action, ByVal Result As DialogResult)
 
-        If Result = DialogResult.OK OrElse Result = DialogResult.Yes Then
+        If IsAccepting(Result) Then
             Dim ErrorMessage As String = Nothing
             If TypeOf Me.HostedControl Is IValidatable AndAlso Not CType(Me.HostedControl, IValidatable).Validate(ErrorMessage) Then
                 MessageBox.Show(ErrorMessage, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -111,6 +111,10 @@ Public Class UserControlHostForm
         If Result <> DialogResult.None Then Me.DialogResult = Result
 
     End Sub
+
+    Private Shared Function IsAccepting(ByVal Result As DialogResult) As Boolean
+        Return Result = DialogResult.OK OrElse Result = DialogResult.Yes
+    End Function
 
     Private Sub UpdateAcceptingButton()
 

@@ -32,6 +32,7 @@ Public Class ExceptionReport : Inherits UserControlHostForm
 
     Private Sub SendReport()
 
+        Dim SmtpClient As SmtpClient = Nothing
         Try
             ' This callback is process-wide and stays set after the send, so it applies to
             ' later TLS connections in the process too.
@@ -39,7 +40,7 @@ Public Class ExceptionReport : Inherits UserControlHostForm
 
             ' Host and port come from the .config's system.net/mailSettings; the vendor's server
             ' where it names none.
-            Dim SmtpClient = New SmtpClient()
+            SmtpClient = New SmtpClient()
             If String.IsNullOrEmpty(SmtpClient.Host) Then SmtpClient.Host = "smtp.vendor.example"
             Dim Proc = System.Diagnostics.Process.GetCurrentProcess
 
@@ -70,6 +71,8 @@ Public Class ExceptionReport : Inherits UserControlHostForm
             SendReportButton.Enabled = False
         Catch ex As Exception
             MessageBox.Show("Could not report the issue to CylaTia: " & ex.Message, "Issue Report Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If SmtpClient IsNot Nothing Then SmtpClient.Dispose()
         End Try
 
 

@@ -9,6 +9,7 @@ Partial Class ScrollGrid
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            If disposing Then RedrawTimer.Dispose()
         Finally
             MyBase.Dispose(disposing)
         End Try

@@ -135,12 +135,13 @@ Public Class ScrollGrid
                 GraphMaxValue.Text = _MaxValue
             Else
                 Dim I As Integer
-                Dim NewScale As Boolean = True
-                Dim CurrentMax As Integer = 0
+                Dim NewScale As Boolean = (Point <= 0.75 * _MaxValue)
+                Dim CurrentMax As Integer = Point
 
-                ' The scan runs before the new reading is stored. If no stored reading is above
-                ' 75% of the scale, the scale shrinks to 1.25 times the largest one. For example,
-                ' a scale of 200 with a peak of 100 becomes 125.
+                ' The scan runs before the new reading is stored, so the new reading is counted
+                ' from the start. If neither it nor any stored reading is above 75% of the scale,
+                ' the scale shrinks to 1.25 times the largest one. For example, a scale of 200
+                ' with a peak of 100 becomes 125.
                 For I = 0 To _MaxPoints
                     If PointBuffer(I) > 0.75 * (_MaxValue) Then NewScale = False
                     If PointBuffer(I) > CurrentMax Then
@@ -230,7 +231,7 @@ Public Class ScrollGrid
             Dim I As Integer
             Dim Points(4) As Drawing.Point
             Dim MyPath As Drawing2D.GraphicsPath
-            Dim Polygon As System.Drawing.SolidBrush
+            Dim Polygon As System.Drawing.SolidBrush = New SolidBrush(Color.DarkGreen)
 
             ' Each segment is filled as a quadrilateral from the two readings down to the bottom
             ' edge. The last point closes the polygon.
@@ -256,15 +257,16 @@ Public Class ScrollGrid
 
                 MyPath = New Drawing2D.GraphicsPath
                 MyPath.AddPolygon(Points)
-                Polygon = New SolidBrush(Color.DarkGreen)
 
                 If e Is Nothing Then
                     GraphDisplay.CreateGraphics.FillPath(Polygon, MyPath)
                 Else
                     e.FillPath(Polygon, MyPath)
                 End If
+                MyPath.Dispose()
 
             Next
+            Polygon.Dispose()
 
             ' The order is fill, then grid, then line, so the grid shows over the fill and the
             ' line over both.
@@ -304,6 +306,8 @@ Public Class ScrollGrid
 
             Next
         Catch ex As Exception
+        Finally
+            Pen.Dispose()
         End Try
     End Sub
 

@@ -37,6 +37,7 @@ Public Class Wizard
 
         ' Unhook the current page first, so a ReadyToAdvance raised after we leave it cannot push
         ' the wizard forward a second time.
+        Dim LeftPage As WizardPage = Me.CurrentPage
         If Me.CurrentPage IsNot Nothing Then RemoveHandler Me.CurrentPage.ReadyToAdvance, AddressOf Me.AutomaticallyAdvance
 
         Dim ContinueNavigating As Boolean = True
@@ -68,14 +69,15 @@ Public Class Wizard
             '2) Adjust the destination index by the appropriate amount until the first relevant page is reached
             Dim IndexIncrement As Integer = If(Destination = WizardNavigation.FirstPage OrElse Destination = WizardNavigation.NextPage, +1, -1)
             ' Walk in the chosen direction, skipping pages that are not currently relevant. The
-            ' walk stops at the first relevant page or when the index leaves the list. Example:
-            ' four pages, current 1, page 2 irrelevant: Next lands on 3.
+            ' walk stops at the first relevant page or when the index leaves the list, and in the
+            ' latter case the wizard stays where it is. Example: four pages, current 1, page 2
+            ' irrelevant: Next lands on 3.
             Do
                 NewPageIndex += IndexIncrement
             Loop Until (NewPageIndex < 0 OrElse NewPageIndex >= Me.Pages.Count OrElse Me.Pages(NewPageIndex).IsCurrentlyRelevant)
 
             '3) Finally display the page
-            If NewPageIndex <> Me.CurrentPageIndex Then
+            If NewPageIndex <> Me.CurrentPageIndex AndAlso NewPageIndex >= 0 AndAlso NewPageIndex < Me.Pages.Count Then
                 Me.CurrentPageIndex = NewPageIndex
                 ' Subscribe only for pages that advance by themselves. The handler was removed at
                 ' the top, so it is never attached twice.
@@ -85,9 +87,14 @@ Public Class Wizard
 
         End If
 
+        ' A self-advancing page that refused, or that the wizard did not leave, is hooked again so
+        ' it can still advance itself later.
+        If Me.CurrentPage Is LeftPage AndAlso LeftPage IsNot Nothing AndAlso LeftPage.AdvancesAutomatically Then AddHandler LeftPage.ReadyToAdvance, AddressOf Me.AutomaticallyAdvance
+
         ' Runs even when the page refused to advance. This re-enables the button the click handler
-        ' disabled, so the user can correct the page and try again.
-        Me.SetButtonsStatus()
+        ' disabled, so the user can correct the page and try again. With no page shown there is
+        ' nothing to set them from.
+        If Me.CurrentPage IsNot Nothing Then Me.SetButtonsStatus()
 
     End Sub
 
@@ -144,11 +151,11 @@ Public Class Wizard
         Set(ByVal value As System.Drawing.Image)
             Me._Image = value
             Me.ImageHost.Image = Me.Image
-            Me.ImageHost.Size = Me.Image.Size
+            If Me.Image IsNot Nothing Then Me.ImageHost.Size = Me.Image.Size
             ' The setter picks the position from the image's shape. Taller than wide docks Left;
-            ' square or wider docks Top. A 100x458 image goes Left. This overwrites any earlier
-            ' ImagePosition, so set ImagePosition after Image.
-            Me.ImagePosition = IIf(Me.Image.Size.Width < Me.Image.Size.Height, WizardImagePosition.Left, WizardImagePosition.Top)
+            ' square or wider docks Top. A 100x458 image goes Left; no image hides the host. This
+            ' overwrites any earlier ImagePosition, so set ImagePosition after Image.
+            If Me.Image Is Nothing Then Me.ImagePosition = WizardImagePosition.None Else Me.ImagePosition = IIf(Me.Image.Size.Width < Me.Image.Size.Height, WizardImagePosition.Left, WizardImagePosition.Top)
             Me.ApplyImageBackColorAutomatically()
             Me.ResizeWindowToContents()
         End Set
@@ -156,7 +163,7 @@ Public Class Wizard
     Private _Image As System.Drawing.Image
     Private Sub ApplyImageBackColorAutomatically()
 
-        If Me.ImagePosition <> WizardImagePosition.None And Me.Image.GetType Is GetType(Bitmap) Then
+        If Me.ImagePosition <> WizardImagePosition.None AndAlso Me.Image.GetType Is GetType(Bitmap) Then
             Dim theImage As Bitmap = CType(Me.Image, Bitmap)
             Dim backColour As Color = BitmapExtensions.GetBackgroundColour(theImage)
             ' Transparent from the sampler means no colour was found, so the current back colour
@@ -333,6 +340,7 @@ Public Class Wizard
             Args.Graphics.DrawLine(BorderPen, TopLeft, TopRight)
 
             Args.Graphics.DrawLine(BorderPen, BottomLeft, BottomRight)
+            BorderPen.Dispose()
 
         End If
 
@@ -349,12 +357,15 @@ Public Class Wizard
             If Container.Padding.Left = 0 Then Container.Padding = New Padding(1, Container.Padding.Top, Container.Padding.Right, Container.Padding.Bottom)
             Dim BorderPen As New Pen(Me.PageBorderColor)
 
-            Dim StartAt As New Point((Args.ClipRectangle.Left), _
+            ' The line runs down the panel's left edge, beside the image, over the rows being
+            ' repainted.
+            Dim StartAt As New Point((Container.ClientRectangle.Left), _
                                      (Args.ClipRectangle.Top))
-            Dim EndAt As New Point((Args.ClipRectangle.Left), _
+            Dim EndAt As New Point((Container.ClientRectangle.Left), _
                                    (Args.ClipRectangle.Bottom))
 
             Args.Graphics.DrawLine(BorderPen, StartAt, EndAt)
+            BorderPen.Dispose()
 
         End If
 
@@ -447,8 +458,8 @@ Public Class Wizard
 
         Me.Pages.Insert(Index, Page)
         Page.Wizard = Me
-        ' Insertions before the current page shift its index, so the same page stays current.
-        If Index < Me.CurrentPageIndex Then Me.CurrentPageIndex += 1
+        ' Insertions at or before the current page shift its index, so the same page stays current.
+        If Index <= Me.CurrentPageIndex Then Me.CurrentPageIndex += 1
         Me.CalculateMinimumRequiredPageHostSize()
 
     End Sub
@@ -460,7 +471,7 @@ Public Class Wizard
             Page.Wizard = Me
         Next
 
-        If Index < Me.CurrentPageIndex Then Me.CurrentPageIndex += Pages.Count
+        If Index <= Me.CurrentPageIndex Then Me.CurrentPageIndex += Pages.Count
         Me.CalculateMinimumRequiredPageHostSize()
     End Sub
 
@@ -610,7 +621,7 @@ Public Class Wizard
 
     Private Sub FinishWizardButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FinishWizardButton.Click
 
-        If Me.CurrentPage.CanAdvance Then Me.FinishWizard()
+        If Me.CurrentPage IsNot Nothing AndAlso Me.CurrentPage.CanAdvance Then Me.FinishWizard()
 
     End Sub
 

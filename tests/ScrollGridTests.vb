@@ -20,11 +20,12 @@ Public Class ScrollGridTests
         Drive(Host, Sub()
                         Dim Scale = Find(Of Label)(Grid, "GraphMaxValue")
                         Dim Scales As New List(Of String)
-                        For Each Reading In {5, 100}.Concat(Enumerable.Repeat(5, 12))
+                        ' The 80 comes after the 100 has left, under a scale of 125: the scale shrinks to 100.
+                        For Each Reading In {5, 100}.Concat(Enumerable.Repeat(5, 11)).Concat({80}).Concat(Enumerable.Repeat(5, 12))
                             Grid.AddValue(Reading)
                             Scales.Add(Scale.Text)
                         Next
-                        Assert.Equal({"10", "125"}.Concat(Enumerable.Repeat("125", 11)).Concat({"10"}), Scales)
+                        Assert.Equal({"10", "125"}.Concat(Enumerable.Repeat("125", 11)).Concat(Enumerable.Repeat("100", 12)).Concat({"10"}), Scales)
 
                         Grid.AutoScale = False
                         Grid.MaxValue = 50

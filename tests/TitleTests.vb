@@ -3,8 +3,10 @@ Public Class TitleTests
     <Fact>
     Sub ExpansionRefreshAndConnectionsShowOnTheTitleBar()
         Dim Bar As New Diagnostics.Title
+        Dim Preset As New Diagnostics.Title With {.IsExpanded = True, .Top = 40}
         Dim Host As New Form
         Host.Controls.Add(Bar)
+        Host.Controls.Add(Preset)
         Dim Raised As New List(Of String)
         AddHandler Bar.ExpansionButtonClick, Sub(Expanded) Raised.Add("expanded " & Expanded)
         AddHandler Bar.RefreshButtonClicked, Sub() Raised.Add("refresh")
@@ -18,6 +20,9 @@ Public Class TitleTests
                         Assert.NotNull(Expansion.Image)
                         Click.Invoke(Expansion, {EventArgs.Empty})
                         Assert.False(Bar.IsExpanded)
+                        ' Expanded before it was shown, it collapses on the first click.
+                        Click.Invoke(Find(Of PictureBox)(Preset, "ExpansionButton"), {EventArgs.Empty})
+                        Assert.False(Preset.IsExpanded)
                         Bar.Collapsible = False
                         Assert.False(Expansion.Visible)
 

@@ -104,6 +104,20 @@ Public Class WizardTests
 
         Dim Cancelled As New Wizard("Setup", New List(Of WizardPage) From {New StepPage("Only"), New StepPage("Other")})
         Assert.Equal(DialogResult.Cancel, Drive(Cancelled, Sub() Click(Cancelled, "Cancel")))
+
+        ' No relevant page after the current one, and none at all: the wizard stays where it is.
+        Dim Stuck As New Wizard("Setup", {New StepPage("Only"), New StepPage("Hidden") With {.Relevant = False}})
+        Assert.Equal(DialogResult.Cancel, Drive(Stuck, Sub()
+                                                           Click(Stuck, "AdvanceToNextPageIn")
+                                                           Assert.Equal("Only|About Only|Step 1 of 2", Heading(Stuck))
+                                                           Click(Stuck, "Cancel")
+                                                       End Sub))
+        Dim Empty As New Wizard("Setup", New WizardPage() {})
+        Assert.Equal(DialogResult.Cancel, Drive(Empty, Sub()
+                                                           Click(Empty, "AdvanceToNextPageIn")
+                                                           Click(Empty, "Finish")
+                                                           Click(Empty, "Cancel")
+                                                       End Sub))
     End Sub
 
     <Fact>
@@ -129,13 +143,16 @@ Public Class WizardTests
 
     <Fact>
     Sub SelfAdvancingPagesMoveOnAndFinishWhenReady()
-        Dim First As New StepPage("First"), Working As New StepPage("Working") With {.Automatic = True}, Closing As New StepPage("Closing") With {.Automatic = True}
+        Dim First As New StepPage("First"), Working As New StepPage("Working") With {.Automatic = True, .Valid = False}, Closing As New StepPage("Closing") With {.Automatic = True}
         Dim Wizard As New Wizard("Setup", {First, Working, Closing})
         Dim Result = Drive(Wizard, Sub()
                                        Click(Wizard, "AdvanceToNextPageIn")
                                        Assert.Equal("Working|About Working|Step 2 of 3", Heading(Wizard))
                                        Assert.False(Enabled(Wizard, "ReturnToPreviousPageIn") Or Enabled(Wizard, "AdvanceToNextPageIn"))
                                        First.Ready()
+                                       Working.Ready()
+                                       Assert.Equal("Working is incomplete", Working.ErrorShown)
+                                       Working.Valid = True
                                        Working.Ready()
                                        Assert.Equal("Closing|About Closing|Step 3 of 3", Heading(Wizard))
                                        Assert.False(Enabled(Wizard, "Finish"))
@@ -169,6 +186,10 @@ Public Class WizardTests
                           Wizard.RemovePages(0, 2)
                           Assert.Equal("B", NextTitle())
                           Assert.Equal("A|About A|Step 1 of 5", Heading(Wizard))
+                          Wizard.InsertPage(0, New StepPage("U"))
+                          Wizard.InsertPages(1, New List(Of WizardPage) From {New StepPage("V")})
+                          Assert.Equal("B", NextTitle())
+                          Wizard.RemovePages(0, 2)
                           Wizard.AppendPage(New StepPage("Large", 500, 400))
                           Assert.Equal(New Size(540, 440), Find(Of Panel)(Wizard, "PageHost").Size)
                           Wizard.InsertPageAfterCurrent(New StepPage("Z"))
@@ -217,6 +238,12 @@ Public Class WizardTests
                           Assert.Equal(Color.Navy.ToArgb, Wizard.ImageBackColor.ToArgb)
 
                           Wizard.ImagePosition = WizardImagePosition.None
+                          Assert.False(Host.Visible)
+                          Assert.Equal(Plain, Wizard.ClientSize)
+
+                          Wizard.ImagePosition = WizardImagePosition.Top
+                          Wizard.Image = Nothing
+                          Assert.Null(Host.Image)
                           Assert.False(Host.Visible)
                           Assert.Equal(Plain, Wizard.ClientSize)
                       End Sub)

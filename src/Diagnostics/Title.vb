@@ -62,7 +62,8 @@ Public Class Title
     Private Sub Title_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.DoubleBuffer, True)
-        bExpanded = False
+        ' Shows the image for the state a caller may have set before the control was shown.
+        IsExpanded = bExpanded
 
     End Sub
 

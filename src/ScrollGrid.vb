@@ -211,7 +211,7 @@ Public Class ScrollGrid
         Next
     End Sub
 
-    Private Sub DrawGraph2(ByVal e As System.Drawing.Graphics)
+    Private Sub DrawFilledGraph(ByVal e As System.Drawing.Graphics)
         Dim Pen As New Pen(Color.YellowGreen, 1)
 
         Try
@@ -231,7 +231,7 @@ Public Class ScrollGrid
             Dim I As Integer
             Dim Points(4) As Drawing.Point
             Dim MyPath As Drawing2D.GraphicsPath
-            Dim Polygon As System.Drawing.SolidBrush = New SolidBrush(Color.DarkGreen)
+            Dim FillBrush As System.Drawing.SolidBrush = New SolidBrush(Color.DarkGreen)
 
             ' Each segment is filled as a quadrilateral from the two readings down to the bottom
             ' edge. The last point closes the polygon.
@@ -259,14 +259,14 @@ Public Class ScrollGrid
                 MyPath.AddPolygon(Points)
 
                 If e Is Nothing Then
-                    GraphDisplay.CreateGraphics.FillPath(Polygon, MyPath)
+                    GraphDisplay.CreateGraphics.FillPath(FillBrush, MyPath)
                 Else
-                    e.FillPath(Polygon, MyPath)
+                    e.FillPath(FillBrush, MyPath)
                 End If
                 MyPath.Dispose()
 
             Next
-            Polygon.Dispose()
+            FillBrush.Dispose()
 
             ' The order is fill, then grid, then line, so the grid shows over the fill and the
             ' line over both.
@@ -359,7 +359,7 @@ Public Class ScrollGrid
     Private Sub GraphDisplay_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles GraphDisplay.Paint
 
         If _FillGraph Then
-            DrawGraph2(e.Graphics)
+            DrawFilledGraph(e.Graphics)
         Else
             DrawGraph(e.Graphics)
         End If

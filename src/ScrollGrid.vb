@@ -212,8 +212,6 @@ Public Class ScrollGrid
     End Sub
 
     Private Sub DrawFilledGraph(ByVal e As System.Drawing.Graphics)
-        Dim Pen As New Pen(Color.YellowGreen, 1)
-
         Try
 
 
@@ -306,8 +304,6 @@ Public Class ScrollGrid
 
             Next
         Catch ex As Exception
-        Finally
-            Pen.Dispose()
         End Try
     End Sub
 

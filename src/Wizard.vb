@@ -74,10 +74,10 @@ Public Class Wizard
             ' irrelevant: Next lands on 3.
             Do
                 NewPageIndex += IndexIncrement
-            Loop Until (NewPageIndex < 0 OrElse NewPageIndex >= Me.Pages.Count OrElse Me.Pages(NewPageIndex).IsCurrentlyRelevant)
+            Loop Until (NewPageIndex < FIRST_PAGE_INDEX OrElse NewPageIndex >= Me.Pages.Count OrElse Me.Pages(NewPageIndex).IsCurrentlyRelevant)
 
             '3) Finally display the page
-            If NewPageIndex <> Me.CurrentPageIndex AndAlso NewPageIndex >= 0 AndAlso NewPageIndex < Me.Pages.Count Then
+            If NewPageIndex <> Me.CurrentPageIndex AndAlso NewPageIndex >= FIRST_PAGE_INDEX AndAlso NewPageIndex < Me.Pages.Count Then
                 Me.CurrentPageIndex = NewPageIndex
                 ' Subscribe only for pages that advance by themselves. The handler was removed at
                 ' the top, so it is never attached twice.
